@@ -143,7 +143,7 @@ Public Class Form1
             Case "T"c
                 Return Color.Crimson
             Case "U"c
-                Return Color.Cyan
+                Return Color.LightPink
             Case "V"c
                 Return Color.DarkBlue
             Case "W"c
@@ -296,7 +296,7 @@ Public Class Form1
             Return "S"c
         ElseIf colornumber = Color.Crimson.ToArgb Then
             Return "T"c
-        ElseIf colornumber = Color.Cyan.ToArgb Then
+        ElseIf colornumber = Color.LightPink.ToArgb Then
             Return "U"c
         ElseIf colornumber = Color.DarkBlue.ToArgb Then
             Return "V"c
@@ -445,7 +445,7 @@ Public Class Form1
             Return "S"c
         ElseIf colornumber = Color.Crimson.ToArgb Then
             Return "T"c
-        ElseIf colornumber = Color.Cyan.ToArgb Then
+        ElseIf colornumber = Color.LightPink.ToArgb Then
             Return "U"c
         ElseIf colornumber = Color.DarkBlue.ToArgb Then
             Return "V"c

@@ -73,13 +73,14 @@ Public Class Form1Tests
         Return IO.Path.Combine(folder, name)
     End Function
 
-    Private Sub SaveImageAs(ByVal path As String)
-        ' Save Image ends by pointing the picture box at the file, which it loads in the background, as between a user's clicks
+    Private Sub ChooseImageFile(ByVal dialog As FileDialog, ByVal path As String)
+        ' Save Image and Open Image point the picture box at the file, which it loads in the background, as between a user's clicks;
+        ' the test waits for that load, since xunit waits for every background operation the test starts
         Dim loaded As Boolean = False
         Dim onLoaded As ComponentModel.AsyncCompletedEventHandler = Sub(sender As Object, e As ComponentModel.AsyncCompletedEventArgs) loaded = True
         AddHandler form.PictureBox1.LoadCompleted, onLoaded
-        form.SaveImageFileDialog.FileName = path
-        Raise(form.SaveImageFileDialog, "OnFileOk", New ComponentModel.CancelEventArgs())
+        dialog.FileName = path
+        Raise(dialog, "OnFileOk", New ComponentModel.CancelEventArgs())
         Dim waited As Integer = 0
         While Not loaded AndAlso waited < 5000
             Application.DoEvents()
@@ -98,17 +99,16 @@ Public Class Form1Tests
 
         form.txtMessage.Text = "Meet at 9."
         form.cmdEncode.PerformClick()
-        SaveImageAs(bmp)
+        ChooseImageFile(form.SaveImageFileDialog, bmp)
         Dim gif As String = IO.Path.ChangeExtension(bmp, ".gif")
-        SaveImageAs(gif)
+        ChooseImageFile(form.SaveImageFileDialog, gif)
         Using saved As Image = Image.FromFile(gif)
             Assert.Equal(Imaging.ImageFormat.Gif, saved.RawFormat)
         End Using
 
         form.PictureBox1.Image = Nothing
         form.txtMessage.Text = ""
-        form.OpenImageFileDialog.FileName = bmp
-        Raise(form.OpenImageFileDialog, "OnFileOk", New ComponentModel.CancelEventArgs())
+        ChooseImageFile(form.OpenImageFileDialog, bmp)
         form.cmdDecode.PerformClick()
         Assert.Equal("Meet at 9.      ", form.txtMessage.Text)
     End Sub

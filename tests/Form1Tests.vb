@@ -42,21 +42,15 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub HelpHandsTheViewerThePageBesideTheProgram()
-        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
-        IO.Directory.CreateDirectory(folder)
-        Dim viewer As String = IO.Path.Combine(folder, "viewer")
-        Dim handed As String = IO.Path.Combine(folder, "handed")
+        Dim viewer As String = TempPath("viewer")
+        Dim handed As String = IO.Path.Combine(IO.Path.GetDirectoryName(viewer), "handed")
         IO.File.WriteAllText(viewer, "#!/bin/sh" & vbLf & "echo ""$1"" > """ & handed & """" & vbLf)
         Diagnostics.Process.Start("chmod", "+x " & viewer).WaitForExit()
         Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", viewer)
 
         form.HelpToolStripMenuItem1.PerformClick()
 
-        Dim waited As Integer = 0
-        While Not IO.File.Exists(handed) AndAlso waited < 5000
-            Threading.Thread.Sleep(100)
-            waited += 100
-        End While
+        WaitUntil(Function() IO.File.Exists(handed))
         Dim page As String = IO.File.ReadAllText(handed).Trim()
         Assert.Equal(IO.Path.Combine(Application.StartupPath, "SecureMessageHelp.html"), page)
         Dim program As String = IO.Path.GetDirectoryName(GetType(Global.SecureMessage.Form1).Assembly.Location)
@@ -73,6 +67,15 @@ Public Class Form1Tests
         Return IO.Path.Combine(folder, name)
     End Function
 
+    Private Shared Sub WaitUntil(ByVal done As Func(Of Boolean))
+        Dim waited As Integer = 0
+        While Not done() AndAlso waited < 5000
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+            waited += 10
+        End While
+    End Sub
+
     Private Sub ChooseImageFile(ByVal dialog As FileDialog, ByVal path As String)
         ' Save Image and Open Image point the picture box at the file, which it loads in the background, as between a user's clicks;
         ' the test waits for that load, since xunit waits for every background operation the test starts
@@ -81,12 +84,7 @@ Public Class Form1Tests
         AddHandler form.PictureBox1.LoadCompleted, onLoaded
         dialog.FileName = path
         Raise(dialog, "OnFileOk", New ComponentModel.CancelEventArgs())
-        Dim waited As Integer = 0
-        While Not loaded AndAlso waited < 5000
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-            waited += 10
-        End While
+        WaitUntil(Function() loaded)
         RemoveHandler form.PictureBox1.LoadCompleted, onLoaded
     End Sub
 

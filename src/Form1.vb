@@ -571,8 +571,10 @@ Public Class Form1
     Private Sub OpenImageFileDialog_FileOk(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles OpenImageFileDialog.FileOk
         If CheckVersion() = True Then
             PictureBox1.ImageLocation = OpenImageFileDialog.FileName
+            Dim oldImg As Image = img
             img = Image.FromFile(OpenImageFileDialog.FileName)
             PictureBox1.Image = img
+            If oldImg IsNot Nothing Then oldImg.Dispose()
         Else
             MakMessage()
         End If
@@ -614,6 +616,7 @@ Public Class Form1
 
     Private Sub cmdDecode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDecode.Click
         If CheckVersion() = True Then
+            If PictureBox1.Image Is Nothing Then Return
             txtMessage.Text = ""
             DecodeImage()
         Else

@@ -16,6 +16,8 @@ Public Class Form1Tests
     <Fact>
     Public Sub EncodeThenDecodeGivesTheMessageBackWithItsPadding()
         form.txtMessage.Text = "Hello World"
+        form.cmdDecode.PerformClick()
+        Assert.Equal("Hello World", form.txtMessage.Text)
         form.cmdEncode.PerformClick()
         Dim picture As Bitmap = form.PictureBox1.Image
         Assert.Equal(4, picture.Width)

@@ -20,8 +20,6 @@ Public Class Form1
     End Sub
 
     Private Sub EncodeMessage()
-        Dim pixelformat As Imaging.PixelFormat = Imaging.PixelFormat.Extended
-
         Dim iHeight As Integer
 
 
@@ -67,18 +65,16 @@ Public Class Form1
     End Sub
 
     Private Sub DecodeImage()
-        Dim pixelformat As Imaging.PixelFormat = Imaging.PixelFormat.Extended
         messageimage = DirectCast(PictureBox1.Image, Bitmap)
 
         Dim iWidth As Integer = messageimage.Size.Width
 
         Dim iHeight As Integer = messageimage.Size.Height
 
-        Dim w As Integer = messageimage.Size.Width
         x = 0
         y = 0
         z = 0
-        zmax = iHeight * w
+        zmax = iHeight * iWidth
 
         Progress.Value = 0
         Progress.Maximum = zmax

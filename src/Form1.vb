@@ -20,7 +20,7 @@ Public Class Form1
     End Sub
 
     Private Sub EncodeMessage()
-        Dim iHeight As Integer
+        Dim iPixels As Integer
 
 
         Dim iWidth As Integer = Math.Sqrt(txtMessage.Text.Length) + 1
@@ -46,9 +46,9 @@ Public Class Form1
                 y = y + 1
             End If
         End While
-        iHeight = (messageimage.Size.Height * messageimage.Size.Width)
-        If zmax < iHeight Then
-            While zmax < iHeight
+        iPixels = (messageimage.Size.Height * messageimage.Size.Width)
+        If zmax < iPixels Then
+            While zmax < iPixels
                 messageimage.SetPixel(x, y, Encode(" "c))
                 x = x + 1
                 zmax = zmax + 1

@@ -777,7 +777,7 @@ Public Class Form1
 
     Private Sub HelpToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpToolStripMenuItem1.Click
 
-        Dim strPath As String = System.Windows.Forms.Application.StartupPath.ToString
+        Dim strPath As String = System.Windows.Forms.Application.StartupPath
         strPath = strPath & "\SecureMessageHelp.html"
         Help.ShowHelp(Me, strPath)
 
@@ -817,7 +817,7 @@ Public Class Form1
     Private Sub SaveTextFileDialog_FileOk(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles SaveTextFileDialog.FileOk
         If CheckVersion() = True Then
             If txtMessage.Text <> "" Then
-                SaveText(SaveTextFileDialog.FileName.ToString)
+                SaveText(SaveTextFileDialog.FileName)
             End If
         Else
             MakMessage()

@@ -548,11 +548,7 @@ Public Class Form1
     End Function
     Private Sub PictureBox1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseClick
         If e.Button = Windows.Forms.MouseButtons.Right Then
-            Dim x As Integer
-            Dim y As Integer
-            x = MousePosition.X
-            y = MousePosition.Y
-            mnuPicture.Show(x, y)
+            mnuPicture.Show(MousePosition.X, MousePosition.Y)
         End If
     End Sub
 
@@ -629,10 +625,8 @@ Public Class Form1
     End Sub
 
     Sub PasteImage()
-        Dim img As Image
         If Clipboard.ContainsImage Then
-            img = Clipboard.GetImage
-            PictureBox1.Image = img
+            PictureBox1.Image = Clipboard.GetImage
         End If
     End Sub
 

@@ -552,7 +552,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub OpenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenImageToolStripMenuItem.Click
+    Private Sub OpenImageToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenImageToolStripMenuItem.Click
         If CheckVersion() = True Then
             OpenImageFileDialog.ShowDialog()
         Else
@@ -838,7 +838,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub OpenToolStripMenuItem_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenToolStripMenuItem.Click
+    Private Sub OpenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenToolStripMenuItem.Click
         If CheckVersion() = True Then
             OpenImageFileDialog.ShowDialog()
         Else
